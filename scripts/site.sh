@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Builds and starts the site on http://localhost:8080/ as root: fastcgi-mono-server4 and nginx.
+# Builds and starts the site on http://localhost:8080/ as root: PostgreSQL with the schema, the SQL
+# Server stand-in of stubs/SqlServer, fastcgi-mono-server4 and nginx.
 #   bash scripts/site.sh start    serve until Ctrl-C
 #   bash scripts/site.sh test     serve while the tests in tests/ run, then stop
 #   bash scripts/site.sh install  only install the Debian packages that are missing
@@ -35,11 +36,30 @@ stop() {
     wait 2>/dev/null || true
 }
 
+database() {
+    read -r version cluster _ < <(pg_lsclusters -h | head -n 1)
+    pg_ctlcluster "$version" "$cluster" start 2>/dev/null || true
+    wait_port 5432
+    local psql=(runuser -u postgres -- psql -v ON_ERROR_STOP=1 -q)
+    if [ -z "$("${psql[@]}" -tAc "SELECT 1 FROM pg_roles WHERE rolname = 'jukskei'")" ]; then
+        "${psql[@]}" -c "CREATE ROLE jukskei LOGIN PASSWORD 'jukskei'"
+    fi
+    if [ -z "$("${psql[@]}" -tAc "SELECT 1 FROM pg_database WHERE datname = '$DB'")" ]; then
+        "${psql[@]}" -c "CREATE DATABASE $DB OWNER jukskei"
+        PGPASSWORD=jukskei psql -h localhost -U jukskei -d $DB -v ON_ERROR_STOP=1 -q \
+            -c "CREATE SCHEMA dbo" -f "$ROOT/src/App_Data/Jukskei.sql"
+    fi
+}
+
 start() {
     install
     dotnet build "$ROOT/src/JukskeiOnPointWeb.vbproj" -nologo -v q
+    dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q -o "$RUN/stubs"
     mkdir -p "$RUN"
+    database
     trap stop EXIT
+    dotnet "$RUN/stubs/SqlServer.dll" --port 1433 --postgres "Host=localhost;Port=5432" >"$RUN/sqlserver.log" 2>&1 &
+    wait_port 1433
     fastcgi-mono-server4 /applications=/:"$ROOT/src" /socket=tcp:127.0.0.1:9000 >"$RUN/fastcgi.log" 2>&1 &
     sed -e "s|@RUN@|$RUN|g" -e "s|@SRC@|$ROOT/src|g" "$ROOT/scripts/nginx.conf" >"$RUN/nginx.conf"
     nginx -c "$RUN/nginx.conf" &
