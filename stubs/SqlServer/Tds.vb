@@ -102,7 +102,7 @@ Friend Class TdsColumn
             type = &H26
         ElseIf fieldType Is GetType(Decimal) Then
             type = &H6A
-            scale = values.OfType(Of Decimal)().Select(Function(d) Decimal.GetBits(d)(3) >> 16 And &HFF).DefaultIfEmpty(0).Max()
+            scale = values.OfType(Of Decimal)().Select(Function(d) CInt(d.Scale)).DefaultIfEmpty(0).Max()
         ElseIf dataTypeName = "date" Then
             type = &H28
         Else
@@ -131,7 +131,7 @@ Friend Class TdsColumn
             Case &H6A
                 Dim bits = Decimal.GetBits(CDec(value))
                 Dim magnitude = (New BigInteger(CUInt(bits(2) And &HFFFFFFFFL)) << 64) + (New BigInteger(CUInt(bits(1) And &HFFFFFFFFL)) << 32) + New BigInteger(CUInt(bits(0) And &HFFFFFFFFL))
-                magnitude *= BigInteger.Pow(10, scale - (bits(3) >> 16 And &HFF))
+                magnitude *= BigInteger.Pow(10, scale - CDec(value).Scale)
                 Dim digits(15) As Byte
                 Dim raw = magnitude.ToByteArray()
                 Array.Copy(raw, digits, Math.Min(16, raw.Length))
