@@ -333,7 +333,7 @@ Public Class _Default
 
     ''' <summary>
     ''' Binds the opponent list by column name, in LISTROUND order. Errors are swallowed and leave
-    ''' the grid as it was last bound.
+    ''' the grid empty.
     ''' </summary>
     Private Sub GridOpponent()
         myCon.Close()
@@ -349,6 +349,8 @@ Public Class _Default
                 Reader.Close()
             End Using
         Catch ex As Exception
+            GVNames.DataSource = Nothing
+            GVNames.DataBind()
 
         Finally
             myCon.Close()
@@ -365,8 +367,8 @@ Public Class _Default
         myCon.Close()
         myCon.Open()
         Try
-            ' An empty or non-numeric round count makes CInt throw. The outer Catch then leaves
-            ' the results grid unbound.
+            ' An empty or non-numeric round count makes CInt throw. The outer Catch then empties
+            ' the results grid.
             If (TextBox2.Text IsNot Nothing) Then
                 ' Only counts from 1 to 11 have a case, and any other value binds nothing. A
                 ' further round needs its own case listing the next RN column.
@@ -552,6 +554,8 @@ Public Class _Default
                 End Select
             End If
         Catch ex As Exception
+            GVResults.DataSource = Nothing
+            GVResults.DataBind()
 
         Finally
             myCon.Close()

@@ -1261,8 +1261,8 @@ Public Class Results
 
     ''' <summary>
     ''' Writes this team's score for the round held in lblRound, together with that round's opponent
-    ''' id and name from Session("VSIDn") and Session("VSn"). Errors are swallowed: the row stays as
-    ''' it was and no message is shown. The caller still recalculates totals and transfers.
+    ''' id and name from Session("VSIDn") and Session("VSn"). Errors are passed on to the caller, so
+    ''' a failed write does not go on to the totals and the transfer.
     ''' </summary>
     Private Sub LoadRoundToText()
         Select Case lblRound.Text
@@ -1299,6 +1299,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             ' Each Case targets only its round's three columns. Nothing but the column suffix and
             ' the VSn and VSIDn session keys changes between Cases.
@@ -1321,6 +1322,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "3"
                 Try
@@ -1341,6 +1343,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "4"
                 Try
@@ -1361,6 +1364,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "5"
                 Try
@@ -1384,6 +1388,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "6"
                 Try
@@ -1404,6 +1409,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "7"
                 Try
@@ -1424,6 +1430,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "8"
                 Try
@@ -1444,6 +1451,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "9"
                 Try
@@ -1464,6 +1472,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "10"
                 Try
@@ -1484,6 +1493,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "11"
                 Try
@@ -1504,6 +1514,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "12"
                 Try
@@ -1524,6 +1535,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
         End Select
     End Sub
@@ -1564,6 +1576,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "2"
                 Try
@@ -1584,6 +1597,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "3"
                 Try
@@ -1604,6 +1618,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
 
             Case "4"
@@ -1625,6 +1640,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "5"
                 Try
@@ -1648,6 +1664,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
 
             Case "6"
@@ -1669,6 +1686,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
 
             Case "7"
@@ -1690,6 +1708,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
 
 
@@ -1712,6 +1731,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "9"
                 Try
@@ -1732,6 +1752,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "10"
                 Try
@@ -1752,6 +1773,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "11"
                 Try
@@ -1772,6 +1794,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
             Case "12"
                 Try
@@ -1792,6 +1815,7 @@ Public Class Results
                     myCon.Close()
                 Catch ex As Exception
                     myCon.Close()
+                    Throw
                 End Try
         End Select
     End Sub
@@ -1823,12 +1847,12 @@ Public Class Results
                     If dr.HasRows Then
                         While dr.Read
                             ' Columns are read by position from Select *, so this sum depends on
-                            ' the table's column order. It adds eleven positions, 7 to 37, three
+                            ' the table's column order. It adds twelve positions, 7 to 40, three
                             ' apart. Adding, dropping or reordering columns in ResultsTBL changes
                             ' which values are summed. Each value goes through ToString and CDec,
                             ' so a NULL or empty cell makes CDec throw. The Catch below then
-                            ' closes the connection and L12 keeps whatever text it already had.
-                            Dim total As Decimal = CDec(dr.GetValue(7).ToString) + CDec(dr.GetValue(10).ToString) + CDec(dr.GetValue(13).ToString) + CDec(dr.GetValue(16).ToString) + CDec(dr.GetValue(19).ToString) + CDec(dr.GetValue(22).ToString) + CDec(dr.GetValue(25).ToString) + CDec(dr.GetValue(28).ToString) + CDec(dr.GetValue(31).ToString) + CDec(dr.GetValue(34).ToString) + CDec(dr.GetValue(37).ToString)
+                            ' closes the connection and passes the error on.
+                            Dim total As Decimal = CDec(dr.GetValue(7).ToString) + CDec(dr.GetValue(10).ToString) + CDec(dr.GetValue(13).ToString) + CDec(dr.GetValue(16).ToString) + CDec(dr.GetValue(19).ToString) + CDec(dr.GetValue(22).ToString) + CDec(dr.GetValue(25).ToString) + CDec(dr.GetValue(28).ToString) + CDec(dr.GetValue(31).ToString) + CDec(dr.GetValue(34).ToString) + CDec(dr.GetValue(37).ToString) + CDec(dr.GetValue(40).ToString)
                             ' Assigning a Decimal to Text formats it with the current culture, so
                             ' 27.5 can come out as "27,5" where the comma is the decimal
                             ' separator. If several rows match, the last one read decides the
@@ -1849,16 +1873,17 @@ Public Class Results
             myCon.Close()
         Catch ex As Exception
             myCon.Close()
+            Throw
         End Try
         ' The read block always ends with the connection closed, so it has to be reopened for the
         ' update. This Open is outside any Try, so a connection failure here leaves the method
-        ' with an exception instead of being swallowed like the others.
+        ' with an exception, as a failed read does.
         myCon.Open()
 
 
         Try
             ' Turns a culture decimal comma into a point before the value is stored as text, e.g.
-            ' "27,5" becomes "27.5". If the read above found no row or failed, this is L12's
+            ' "27,5" becomes "27.5". If the read above found no row, this is L12's
             ' earlier text, not a freshly computed total.
             Dim TotDec As String = L12.Text.Replace(",", ".")
             ' This filter has only TournID and Teamid, while the read above also matches TourDiv
@@ -1874,9 +1899,10 @@ Public Class Results
             End Using
             myCon.Close()
         Catch ex As Exception
-            ' A failed Total update is silent. The score handler still goes on to transfer to
+            ' A failed Total update is passed on, so the score handler does not transfer to
             ' Default.aspx.
             myCon.Close()
+            Throw
         End Try
 
     End Sub
@@ -1902,9 +1928,8 @@ Public Class Results
                     If dr.HasRows Then
                         While dr.Read
                             ' Same positional sum as in TotUpdate, for the opponent's row. A NULL
-                            ' or empty cell here leaves L13 unchanged, and that earlier text is
-                            ' what gets written as the opponent's Total.
-                            Dim total As Decimal = CDec(dr.GetValue(7).ToString) + CDec(dr.GetValue(10).ToString) + CDec(dr.GetValue(13).ToString) + CDec(dr.GetValue(16).ToString) + CDec(dr.GetValue(19).ToString) + CDec(dr.GetValue(22).ToString) + CDec(dr.GetValue(25).ToString) + CDec(dr.GetValue(28).ToString) + CDec(dr.GetValue(31).ToString) + CDec(dr.GetValue(34).ToString) + CDec(dr.GetValue(37).ToString)
+                            ' or empty cell here throws, and the Catch passes the error on.
+                            Dim total As Decimal = CDec(dr.GetValue(7).ToString) + CDec(dr.GetValue(10).ToString) + CDec(dr.GetValue(13).ToString) + CDec(dr.GetValue(16).ToString) + CDec(dr.GetValue(19).ToString) + CDec(dr.GetValue(22).ToString) + CDec(dr.GetValue(25).ToString) + CDec(dr.GetValue(28).ToString) + CDec(dr.GetValue(31).ToString) + CDec(dr.GetValue(34).ToString) + CDec(dr.GetValue(37).ToString) + CDec(dr.GetValue(40).ToString)
                             ' Same culture-dependent formatting as L12. The last matching row read
                             ' wins.
                             L13.Text = total
@@ -1918,6 +1943,7 @@ Public Class Results
             myCon.Close()
         Catch ex As Exception
             myCon.Close()
+            Throw
         End Try
 
         ' Reopens the connection for the update because the read block always closes it. An
@@ -1927,7 +1953,7 @@ Public Class Results
 
         Try
             ' Same normalisation for the opponent's total, e.g. "12,5" becomes "12.5". It also
-            ' carries L13's earlier text if the read above did not set it.
+            ' carries L13's earlier text if the read above found no row.
             Dim TotDec As String = L13.Text.Replace(",", ".")
             ' As in TotUpdate, this matches on TournID and Teamid only, so every row of the
             ' opponent in the tournament gets this Total.
@@ -1942,6 +1968,7 @@ Public Class Results
             myCon.Close()
         Catch ex As Exception
             myCon.Close()
+            Throw
         End Try
     End Sub
     ''' <summary>

@@ -64,6 +64,35 @@ Public Class ResultsCaptureTests
     End Sub
 
     <Fact>
+    Public Sub BothTotalsCountTheTwelfthRound()
+        Using tournament As New Tournament(rounds:=12)
+            tournament.Execute("UPDATE dbo.ResultsTBL SET RN12 = 1 WHERE TournID = @Code AND Teamid IN (1, 3)")
+            Dim site = OpenResults(tournament)
+            site.Click("B2")
+            site.Click("S3")
+
+            Assert.Equal("8.50", tournament.Result("Eagles", "Total"))
+            Assert.Equal("13.50", tournament.Result("Hawks", "Total"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AScoreTheDatabaseRefusesIsNotShownAsSaved()
+        Using tournament As New Tournament
+            ' The database refuses a round 1 score of 0, as the captain's own cell gets from S1.
+            tournament.Execute("ALTER TABLE dbo.ResultsTBL ADD CONSTRAINT refuse_round1_zero CHECK (RN1 <> 0) NOT VALID")
+            Try
+                Dim site = OpenResults(tournament)
+                site.Click("B1")
+                Assert.Throws(Of HttpRequestException)(Sub() site.Click("S1"))
+                Assert.Equal({"5.00", "10.00"}, {"Eagles", "Lions"}.Select(Function(team) tournament.Result(team, "Total")))
+            Finally
+                tournament.Execute("ALTER TABLE dbo.ResultsTBL DROP CONSTRAINT refuse_round1_zero")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ScoreBeforeAnyRoundAsksForARoundAndWritesNothing()
         Using tournament As New Tournament
             Dim site = OpenResults(tournament)
