@@ -13,9 +13,7 @@ Public Class _Default
     ''' created.
     ''' </summary>
     Dim myCon As New SqlConnection(System.Configuration.ConfigurationManager.ConnectionStrings("Jukskei.My.MySettings.JukskeiConnectionString").ConnectionString)
-    Dim diff As String
     Dim Cnt As Integer = 0
-    Dim TCnt As Integer = 0
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Request.Browser.IsMobileDevice Then
@@ -86,7 +84,6 @@ Public Class _Default
         Try
             lblMessage.Text = Nothing
             myCon.Open()
-            Dim MyDate As Date = CDate(DateTime.Now.ToShortDateString)
 
             Using chkusercmd As New SqlCommand("Select * FROM dbo.WebEntry WHERE CellNr = @CNR and TNDate = @Date", myCon)
                 chkusercmd.Parameters.AddWithValue("@CNR", TxtPhoneNumber.Text)
