@@ -222,7 +222,7 @@ Public Class Results
     ''' Round n reads Session("VSn") and Session("VSIDn"), so those keys must exist for every
     ''' visible round.
     ''' </summary>
-    Protected Sub Button1_Click(sender As Object, e As EventArgs) Handles B1.Click
+    Protected Sub B1_Click(sender As Object, e As EventArgs) Handles B1.Click
         ' Resets the score labels and highlight left from a previously selected round before
         ' switching to this one.
         Call CLEARSCORE()
@@ -262,7 +262,7 @@ Public Class Results
     End Sub
 
     ''' <summary>
-    ''' B2 to B12 follow the same steps as Button1_Click, each with its own round number and VSn and
+    ''' B2 to B12 follow the same steps as B1_Click, each with its own round number and VSn and
     ''' VSIDn session keys.
     ''' </summary>
     Protected Sub B2_Click(sender As Object, e As EventArgs) Handles B2.Click
@@ -1554,7 +1554,7 @@ Public Class Results
                     myCon.Close()
                     myCon.Open()
                     ' The opponent's row is matched by Teamid = Session("VSID1"), the same value
-                    ' Button1_Click put into Label6. TotVSUpdate later uses Label6 to recompute
+                    ' B1_Click put into Label6. TotVSUpdate later uses Label6 to recompute
                     ' that row's Total.
                     Dim query As String = "UPDATE dbo.ResultsTBL SET RN1 = @RN1, TIDRn1 = @TIDRN1, TNmeRn1 = @TNmeRN1 WHERE TournID = @TID and TourDiv = @TDIV and TourSub = @TSUB and Teamid = @TMID"
                     Using command As New SqlCommand(query, myCon)
