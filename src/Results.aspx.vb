@@ -18,16 +18,16 @@ Public Class Results
     Private myCon As New SqlConnection(ConfigurationManager.ConnectionStrings("Jukskei.My.MySettings.JukskeiConnectionString").ConnectionString)
     ''' <summary>
     ''' Runs on every request, including postbacks, before any click handler. Round-button
-    ''' visibility is therefore recomputed from Session("totrounds") each time.
+    ''' visibility is therefore recomputed from Session("TotRounds") each time.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' PNr is copied into the label here. The score and cancel handlers pass it on to
         ' Default.aspx as PNr1.
         lblPNumber.Text = Session("PNr")
-        ' With no totrounds in the session, the round buttons keep their current visibility.
-        If Session("totrounds") Is Nothing Then
+        ' With no TotRounds in the session, the round buttons keep their current visibility.
+        If Session("TotRounds") Is Nothing Then
         Else
-            lblTotRounds.Text = Session("totrounds")
+            lblTotRounds.Text = Session("TotRounds")
             ' CInt throws on an empty or non-numeric value, and this handler has no Try.
             Select Case CInt(lblTotRounds.Text)
                 ' Only the first N round buttons are shown, for N from 1 to 12. For example, 4
